@@ -3,7 +3,7 @@ Imports System.Globalization
 Imports System.Web
 Imports Cylaza.Sysatro.CAS.Domain.TheaterBLL
 
-Partial Class Theatre_TheatrePendingRequistionList
+Partial Public Class Theatre_TheatrePendingRequistionList
     Inherits System.Web.UI.Page
     Private _genFun As New GenFunction
 

@@ -556,7 +556,7 @@ Public Class theatre_theatrependingrequistionlist_aspx
         ' inside it refreshes only this region.
         ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control14))
         ctrl.ID = "UpdParameter"
-        CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 100%; height: 100%; margin-top: 0px !important; box-sizing: border-box;")
+        TryCast(CObj(ctrl), IAttributeAccessor)?.SetAttribute("style", "width: 100%; height: 100%; margin-top: 0px !important; box-sizing: border-box;")
         Return ctrl
     End Function
 
