@@ -15,9 +15,9 @@ if [ -z "$(as_postgres psql -tAc "SELECT 1 FROM pg_database WHERE datname = 'the
     as_postgres psql -q -d theatre -c "GRANT ALL ON ALL TABLES IN SCHEMA public TO theatre"
 fi
 
-export MONO_IOMAP=all
 fastcgi-mono-server4 /applications=/:"$PWD/src" /socket=tcp:127.0.0.1:9094 &
 nginx -e stderr -p "$PWD/" -c deploy/nginx.conf &
 trap 'kill $(jobs -p) 2>/dev/null' EXIT
+trap exit INT TERM
 echo "Serving http://127.0.0.1:8094/Theatre/TheatrePendingRequistionList.aspx"
 wait -n
