@@ -6,7 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src/App.vbproj -nologo -v q
 
-pg_ctlcluster 15 main start 2>/dev/null || pg_ctlcluster 15 main status >/dev/null
+pg_ctlcluster 15 main start >/dev/null 2>&1 || pg_ctlcluster 15 main status >/dev/null
 as_postgres() { (cd / && runuser -u postgres -- "$@"); }
 if [ -z "$(as_postgres psql -tAc "SELECT 1 FROM pg_database WHERE datname = 'theatre'")" ]; then
     as_postgres psql -q -c "CREATE ROLE theatre LOGIN PASSWORD 'theatre'"

@@ -57,6 +57,11 @@ Public Class PageTests
         Return Regex.IsMatch(row, "id=""" & badge & """[^>]*style='display:block;")
     End Function
 
+    ''' <summary>Whether the row shows its AP, AC and AD badges.</summary>
+    Private Shared Function AssessmentBadges(row As String) As Boolean()
+        Return {"DivAssPending", "DivAssComp", "DivAssDelet"}.Select(Function(badge) Shows(row, badge)).ToArray()
+    End Function
+
     Private Function OpenBrowser() As ChromeDriver
         Dim options As New ChromeOptions With {.BinaryLocation = "/usr/bin/chromium"}
         options.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking",
@@ -181,10 +186,10 @@ Public Class PageTests
         Dim pending As String = RowOf(html, "T-P")
         Assert.Contains("<b>RQ</b>", pending)
         Assert.Contains("<b>AK</b>", RowOf(html, "T-C"))
-        Assert.Equal({True, False, False}, {"DivAssPending", "DivAssComp", "DivAssDelet"}.Select(Function(b) Shows(pending, b)))
-        Assert.Equal({False, True, False}, {"DivAssPending", "DivAssComp", "DivAssDelet"}.Select(Function(b) Shows(RowOf(html, "T-C"), b)))
-        Assert.Equal({False, False, True}, {"DivAssPending", "DivAssComp", "DivAssDelet"}.Select(Function(b) Shows(RowOf(html, "T-X"), b)))
-        Assert.Equal({False, False, False}, {"DivAssPending", "DivAssComp", "DivAssDelet"}.Select(Function(b) Shows(RowOf(html, "T-NONE"), b)))
+        Assert.Equal({True, False, False}, AssessmentBadges(pending))
+        Assert.Equal({False, True, False}, AssessmentBadges(RowOf(html, "T-C")))
+        Assert.Equal({False, False, True}, AssessmentBadges(RowOf(html, "T-X")))
+        Assert.Equal({False, False, False}, AssessmentBadges(RowOf(html, "T-NONE")))
         ' Surgery type and surgery are empty cells: the cell after the name, and the M badge's cell.
         Assert.Matches("Test Patient\s*</td>\s*<td>\s*</td>\s*<td>\s*<div id=""DivMultipleSur""[^>]*>\s*<b>M</b>\s*</div>\s*</td>", pending)
     End Sub
