@@ -23,7 +23,7 @@ Public Class GenFunction
     ''' applied. When onDocumentReady is False the script runs as soon as it arrives.
     ''' </summary>
     Public Sub RunScript(ByVal page As Page, ByVal script As String, ByVal onDocumentReady As Boolean)
-        ScriptManager.RegisterStartupScript(page, page.GetType(), "RunScript", script, True)
+        ScriptManager.RegisterStartupScript(page, page.GetType(), script, script, True)
     End Sub
 
     ''' <summary>Appends an entry to App_Data/ErrorLog.txt, making the folder when missing.</summary>

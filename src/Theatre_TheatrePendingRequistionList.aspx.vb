@@ -65,9 +65,10 @@ Partial Public Class Theatre_TheatrePendingRequistionList
                 rptPendingData.DataBind()
             End If
         Catch ex As Exception
-            ' Every failure ends here, including invalid dates. It is only logged, and the
-            ' repeater keeps whatever it showed before.
+            ' Every failure ends here, including invalid dates. It is logged and the user is told
+            ' that the repeater still shows the earlier list.
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "alert('The list could not be loaded. The rows shown, if any, are from the earlier search.');", False)
         End Try
     End Sub
 

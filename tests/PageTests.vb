@@ -152,6 +152,7 @@ Public Class PageTests
             {"txtFromDate", "31/02/2026"}, {"txtToDate", "01/03/2026"}}
         Dim reply As String = Http.PostAsync(PageUrl, New FormUrlEncodedContent(form)).Result.Content.ReadAsStringAsync().Result
         Assert.NotNull(RowOf(reply, "T-KEPT"))
+        Assert.Contains("The list could not be loaded.", reply)
         Assert.Contains("invalid From Date", File.ReadAllText(log).Substring(CInt(before)))
     End Sub
 
