@@ -23,27 +23,26 @@ Partial Public Class Theatre_TheatrePendingRequistionList
         Dim dtPendngRequisition As New DataTable
         Try
             Dim strCondition As String = ""
-            Dim d As Date
-            Dim d2 As Date
-            If _genFun.ConvertToDate(FromDate, d, "dd/MM/yyyy") Then
+            Dim parsedFromDate As Date
+            Dim parsedToDate As Date
+            If _genFun.ConvertToDate(FromDate, parsedFromDate, "dd/MM/yyyy") Then
             Else
                 Throw New Exception("invalid From Date")
 
             End If
-            If _genFun.ConvertToDate(TDate, d2, "dd/MM/yyyy") Then
+            If _genFun.ConvertToDate(TDate, parsedToDate, "dd/MM/yyyy") Then
             Else
                 Throw New Exception("invalid To Date")
             End If
             ' Only the parsed dates are written back, in invariant dd/MM/yyyy text, so the typed
             ' text never enters the condition. TRUNC makes both ends whole days, so the To date is
             ' inclusive. Only statuses A and R are listed.
-            strCondition = "          AND TRUNC(RQ_SURDATE) >= TO_DATE('" & d.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "','dd/MM/yyyy') AND TRUNC(RQ_SURDATE)<= TO_DATE('" & d2.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "','dd/MM/yyyy')  AND NVL (RQ_STATUS, 'N') IN ('A', 'R')"
+            strCondition = "          AND TRUNC(RQ_SURDATE) >= TO_DATE('" & parsedFromDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "','dd/MM/yyyy') AND TRUNC(RQ_SURDATE)<= TO_DATE('" & parsedToDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "','dd/MM/yyyy')  AND NVL (RQ_STATUS, 'N') IN ('A', 'R')"
             ' A null PRC_PRIMARY counts as primary.
             strCondition = strCondition & " AND nvl(PATSURREQMAST.PRC_PRIMARY,'Y')='Y' "
 
             dtPendngRequisition = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetSurgeryPendingRequesition(strCondition.Trim)
             If dtPendngRequisition.Rows.Count > 0 Then
-                Dim strPendingRequisiton As String = ""
                 rptPendingData.DataSource = dtPendngRequisition
                 rptPendingData.DataBind()
                 'if surgery assessment is enabled show action buttons
